@@ -6,16 +6,16 @@ Imports Xunit
 ''' Drives the main form as the program makes it, through its controls found by name.
 ''' </summary>
 Public Class FormTests
-    Implements IDisposable
+    Implements IClassFixture(Of LocalSearchStandIn), IDisposable
 
     Private ReadOnly program As Assembly = GetType(YahooLocalSearchVB.frmSearch).Assembly
     Private ReadOnly settings As ApplicationSettingsBase
     Private form As Form
 
-    Public Sub New()
+    Public Sub New(ByVal service As LocalSearchStandIn)
         ' Start each test from the default settings, whatever an earlier run saved.
-        settings = CType(program.GetType("YahooLocalSearchVB.My.MySettings").GetProperty("Default").GetValue(Nothing), ApplicationSettingsBase)
         ' (Mono's ApplicationSettingsBase.Reset keeps the saved values.)
+        settings = CType(program.GetType("YahooLocalSearchVB.My.MySettings").GetProperty("Default").GetValue(Nothing), ApplicationSettingsBase)
         For Each setting As SettingsProperty In settings.Properties
             settings(setting.Name) = setting.DefaultValue
         Next
@@ -40,6 +40,37 @@ Public Class FormTests
         Return form.Controls.Find(name, True).Single()
     End Function
 
+    Private Function Grid() As DataGridView
+        Return CType(Find("dataGridView1"), DataGridView)
+    End Function
+
+    ''' <summary>Types into the main form and clicks Search; returns what CaptionOfBoxShownBy does.</summary>
+    Private Function Search(ByVal business As String, ByVal zipCode As String) As String
+        CreateMainForm()
+        Find("txtBusinessOrProduct").Text = business
+        Find("txtZipCode").Text = zipCode
+        Return CaptionOfBoxShownBy(AddressOf CType(Find("btnSearch"), Button).PerformClick)
+    End Function
+
+    ''' <summary>
+    ''' Runs the click. A message box that it shows is closed from a timer that ticks inside the
+    ''' box's modal loop, and its caption is returned; Nothing where no box was shown.
+    ''' </summary>
+    Private Function CaptionOfBoxShownBy(ByVal click As Action) As String
+        Dim caption As String = Nothing
+        Using timer As New Timer With {.Interval = 100}
+            AddHandler timer.Tick, Sub()
+                                       Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot form)
+                                       If box Is Nothing Then Return
+                                       caption = box.Text
+                                       box.Close()
+                                   End Sub
+            timer.Start()
+            click()
+        End Using
+        Return caption
+    End Function
+
     <Fact>
     Public Sub MainFormShowsTheSavedZipCode()
         Assert.Equal("67208", CreateMainForm().Controls.Find("txtZipCode", True).Single().Text)
@@ -48,6 +79,29 @@ Public Class FormTests
         settings("MyZipCode") = "67202"
         settings.Save()
         Assert.Equal("67202", CreateMainForm().Controls.Find("txtZipCode", True).Single().Text)
+    End Sub
+
+    <Theory>
+    <InlineData("pizza", "67202", "Old Town Pie Works|Prairie Oven Pizza|Slice & Dice Pizza")>
+    <InlineData("Slice & Dice", "67208", "Slice & Dice Pizza")>
+    Public Sub SearchFillsTheGridNearestFirstAndSavesTheZipCode(ByVal business As String, ByVal zipCode As String, ByVal titles As String)
+        Assert.Null(Search(business, zipCode))
+
+        Dim shown = Grid().Rows.Cast(Of DataGridViewRow)().Select(Function(row) row.Cells("Title").Value.ToString())
+        Assert.Equal(titles, String.Join("|", shown))
+        settings.Reload()
+        Assert.Equal(zipCode, settings("MyZipCode"))
+    End Sub
+
+    <Theory>
+    <InlineData("", "67202", "Search Invalid")>
+    <InlineData("pizza", "", "Search Invalid")>
+    <InlineData("pizza", "6720", "Error")>
+    <InlineData("pizza", "99999", "Error")>
+    <InlineData("sushi", "67208", "Error")>
+    Public Sub SearchErrorsShowTheirMessageBox(ByVal business As String, ByVal zipCode As String, ByVal caption As String)
+        Assert.Equal(caption, Search(business, zipCode))
+        Assert.Equal(0, Grid().Rows.Count)
     End Sub
 
 End Class
