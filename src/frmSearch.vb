@@ -106,7 +106,11 @@ Public Class frmSearch
            (target.Scheme <> Uri.UriSchemeHttp AndAlso target.Scheme <> Uri.UriSchemeHttps) Then
             Throw New ArgumentException("Invalid or Missing URL", "url")
         End If
-        Process.Start(target.AbsoluteUri)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", target.AbsoluteUri)
+        Else
+            Process.Start(target.AbsoluteUri)
+        End If
     End Sub
 
 End Class

@@ -1,4 +1,5 @@
 Imports System.Configuration
+Imports System.IO
 Imports System.Reflection
 Imports Xunit
 
@@ -71,6 +72,22 @@ Public Class FormTests
         Return caption
     End Function
 
+    ''' <summary>
+    ''' Points xdg-open at the browser stand-in, which records the addresses that it is given in
+    ''' the file whose path this returns.
+    ''' </summary>
+    Private Function RecordBrowsing() As String
+        Dim record As String = Path.GetTempFileName()
+        File.Delete(record)
+        Environment.SetEnvironmentVariable("BROWSER", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "browser"))
+        Environment.SetEnvironmentVariable("BROWSER_LOG", record)
+        Return record
+    End Function
+
+    Private Function MenuItem(ByVal name As String) As ToolStripItem
+        Return Grid().ContextMenuStrip.Items(name)
+    End Function
+
     <Fact>
     Public Sub MainFormShowsTheSavedZipCode()
         Assert.Equal("67208", CreateMainForm().Controls.Find("txtZipCode", True).Single().Text)
@@ -102,6 +119,32 @@ Public Class FormTests
     Public Sub SearchErrorsShowTheirMessageBox(ByVal business As String, ByVal zipCode As String, ByVal caption As String)
         Assert.Equal(caption, Search(business, zipCode))
         Assert.Equal(0, Grid().Rows.Count)
+    End Sub
+
+    <Theory>
+    <InlineData("mapURLToolStripMenuItem", "MapUrl")>
+    <InlineData("businessURLToolStripMenuItem", "BusinessUrl")>
+    <InlineData("detailsToolStripMenuItem", "Url")>
+    Public Sub MenuOpensTheSelectedResultsAddressInTheBrowser(ByVal item As String, ByVal column As String)
+        Dim record As String = RecordBrowsing()
+        Search("pizza", "67208")
+        Grid().CurrentCell = Grid().Rows(2).Cells(0)
+
+        Assert.Null(CaptionOfBoxShownBy(AddressOf MenuItem(item).PerformClick))
+        For wait As Integer = 1 To 100
+            If File.Exists(record) AndAlso File.ReadAllText(record).EndsWith(vbLf) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal({Grid().Rows(2).Cells(column).Value.ToString()}, File.ReadAllLines(record))
+    End Sub
+
+    <Fact>
+    Public Sub BusinessWithoutWebSiteShowsAnErrorAndOpensNothing()
+        Dim record As String = RecordBrowsing()
+        Search("Slice & Dice", "67208")
+
+        Assert.Equal("Business URL Error", CaptionOfBoxShownBy(AddressOf MenuItem("businessURLToolStripMenuItem").PerformClick))
+        Assert.False(File.Exists(record))
     End Sub
 
 End Class
