@@ -12,14 +12,8 @@ Module Program
     ''' <summary>Listings farther than this from the zip code's centre are not found.</summary>
     Private Const RadiusMiles As Double = 25
 
-    Private Class Listing
-        Public Fields As String()
-        Public Latitude As Double
-        Public Longitude As Double
-    End Class
-
     Private ReadOnly zipCentres As New Dictionary(Of String, Double())
-    Private ReadOnly listings As New List(Of Listing)
+    Private ReadOnly listings As New List(Of String())
 
     Sub Main(ByVal args As String())
         For Each line As String In File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "listings.txt"))
@@ -28,7 +22,7 @@ Module Program
             If fields.Length = 3 Then
                 zipCentres(fields(0)) = New Double() {Number(fields(1)), Number(fields(2))}
             ElseIf fields.Length = 10 Then
-                listings.Add(New Listing With {.Fields = fields, .Latitude = Number(fields(7)), .Longitude = Number(fields(8))})
+                listings.Add(fields)
             End If
         Next
         Dim port As String = If(args.Length > 0, args(0), "8089")
@@ -88,20 +82,20 @@ Module Program
     ''' </summary>
     Private Sub WriteResults(ByVal writer As XmlWriter, ByVal query As String, ByVal centre As Double(), ByVal results As Integer)
         Dim found = (From listing In listings
-                     Where listing.Fields(0).IndexOf(query, StringComparison.OrdinalIgnoreCase) >= 0 OrElse
-                           listing.Fields(1).IndexOf(query, StringComparison.OrdinalIgnoreCase) >= 0
-                     Let miles = Distance(centre(0), centre(1), listing.Latitude, listing.Longitude)
+                     Where listing(0).IndexOf(query, StringComparison.OrdinalIgnoreCase) >= 0 OrElse
+                           listing(1).IndexOf(query, StringComparison.OrdinalIgnoreCase) >= 0
+                     Let miles = Distance(centre(0), centre(1), Number(listing(7)), Number(listing(8)))
                      Where miles <= RadiusMiles
                      Order By miles
                      Select listing, miles).ToList()
-        Dim returned = found.Take(Math.Max(results, 0)).ToList()
+        Dim returned = found.Take(results).ToList()
 
         writer.WriteStartElement("ResultSet")
         writer.WriteAttributeString("totalResultsAvailable", found.Count.ToString())
         writer.WriteAttributeString("totalResultsReturned", returned.Count.ToString())
         writer.WriteAttributeString("firstResultPosition", "1")
         For Each hit In returned
-            Dim f As String() = hit.listing.Fields
+            Dim f As String() = hit.listing
             Dim details As String = "http://local.example.com/details?name=" & Uri.EscapeDataString(f(0)) & "&zip=" & f(5)
             writer.WriteStartElement("Result")
             writer.WriteElementString("Title", f(0))

@@ -28,14 +28,13 @@ Public Class FormTests
     End Sub
 
     ''' <summary>My.MyApplication.OnCreateMainForm, as the program runs it at its start.</summary>
-    Private Function CreateMainForm() As Form
+    Private Sub CreateMainForm()
         Dim application As Object = Activator.CreateInstance(program.GetType("YahooLocalSearchVB.My.MyApplication"), True)
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         application.GetType().GetMethod("OnCreateMainForm", flags).Invoke(application, Nothing)
         form = CType(application.GetType().GetProperty("MainForm", flags).GetValue(application), Form)
         form.Show()
-        Return form
-    End Function
+    End Sub
 
     Private Function Find(ByVal name As String) As Control
         Return form.Controls.Find(name, True).Single()
@@ -90,12 +89,14 @@ Public Class FormTests
 
     <Fact>
     Public Sub MainFormShowsTheSavedZipCode()
-        Assert.Equal("67208", CreateMainForm().Controls.Find("txtZipCode", True).Single().Text)
+        CreateMainForm()
+        Assert.Equal("67208", Find("txtZipCode").Text)
         form.Dispose()
 
         settings("MyZipCode") = "67202"
         settings.Save()
-        Assert.Equal("67202", CreateMainForm().Controls.Find("txtZipCode", True).Single().Text)
+        CreateMainForm()
+        Assert.Equal("67202", Find("txtZipCode").Text)
     End Sub
 
     <Theory>
