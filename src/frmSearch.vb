@@ -41,13 +41,13 @@ Public Class frmSearch
 
             ' Escape the name so spaces or "&" cannot break the query string, for example "A&W"
             ' becomes "A%26W".
-            Dim businessVb As String = Uri.EscapeDataString(business)
+            Dim query As String = Uri.EscapeDataString(business)
             ' Zip codes shorter than 5 characters make Substring throw, and the Catch below
             ' reports it. The box allows at most 5 characters.
-            Dim zipCodeVb As String = zipCode.Substring(0, 5)
+            Dim zip As String = zipCode.Substring(0, 5)
             ''newer form of search url adapted to vb.net
             Dim yqlURL As String = "http://local.yahooapis.com/LocalSearchService/V2/localSearch?appid=YOUR_APP_ID" _
-                    + "&query=" + businessVb + "&zip=" + zipCodeVb + "&results=20"
+                    + "&query=" + query + "&zip=" + zip + "&results=20"
             Dim yqlReq As HttpWebRequest = DirectCast(WebRequest.Create(yqlURL), HttpWebRequest)
             Dim yqlResp As HttpWebResponse = DirectCast(yqlReq.GetResponse(), HttpWebResponse)
             Using yqlResp
