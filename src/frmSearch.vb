@@ -73,16 +73,14 @@ Public Class frmSearch
         Try
             ' Column 10 depends on the column order of the generated table. No selected row or an
             ' empty cell throws here and is caught.
-            Dim business As String = dataGridView1.SelectedRows(0).Cells(10).Value.ToString()
-            OpenWebPage(business)
+            OpenWebPage(dataGridView1.SelectedRows(0).Cells(10).Value.ToString())
         Catch
             MessageBox.Show("Invalid or Missing URL", "Map URL Error")
         End Try
     End Sub
     Private Sub businessURLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles businessURLToolStripMenuItem.Click
         Try
-            Dim business As String = dataGridView1.SelectedRows(0).Cells(11).Value.ToString()
-            OpenWebPage(business)
+            OpenWebPage(dataGridView1.SelectedRows(0).Cells(11).Value.ToString())
         Catch
             MessageBox.Show("Invalid or Missing URL", "Business URL Error")
         End Try
@@ -90,8 +88,7 @@ Public Class frmSearch
 
     Private Sub detailsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles detailsToolStripMenuItem.Click
         Try
-            Dim business As String = dataGridView1.SelectedRows(0).Cells(8).Value.ToString()
-            OpenWebPage(business)
+            OpenWebPage(dataGridView1.SelectedRows(0).Cells(8).Value.ToString())
         Catch
             MessageBox.Show("Invalid or Missing URL", "Business Details URL Error")
         End Try
